@@ -205,9 +205,9 @@ Public Class frmMain
         Kyokugen = IO.Directory.GetLogicalDrives
         Dim I As Integer
         For I = 0 To UBound(Kyokugen)
-            ' Only the first two characters are used, for example "C:", which become the drive
-            ' node text that GotoPath matches.
-            Me.Add_Drive(Mid(Kyokugen(I), 1, 2))
+            ' The root without its separator, for example "C:", becomes the drive node text that
+            ' GotoPath matches.
+            Me.Add_Drive(IO.Path.GetPathRoot(Kyokugen(I)).TrimEnd(IO.Path.DirectorySeparatorChar))
         Next
 
         GPath = ApriPath + "\Temp"
@@ -323,7 +323,7 @@ ErrHandle:
 
         If Not P1.Image Is Nothing Then
             adjSize()
-            im1.Images.Add(B)
+            im1.Images.Add(B.Clone())
             L2.Items(i).ImageIndex = (im1.Images.Count - 1)
             Dim tmp As Boolean
             tmp = L2.Items(i).Selected
@@ -352,7 +352,7 @@ ErrHandle:
         Dim PNts As Pen = New Pen(colts)
         Dim PNtl As Pen = New Pen(coltl)
         Dim PNbs As Pen = New Pen(colbs)
-        B = New Bitmap(THeight, TWidth, Imaging.PixelFormat.Format64bppPArgb)
+        B = New Bitmap(THeight, TWidth, Imaging.PixelFormat.Format32bppPArgb)
         Dim G As Graphics = Graphics.FromImage(B)
         If Strech_Image Then
             If P1.Height > P1.Width Then
@@ -416,10 +416,10 @@ ErrHandle:
 
         Try
             For I = 0 To T1.GetNodeCount(False) - 1
-                If Mid(path, 1, 2).ToLower = T1.Nodes(I).Text.ToLower Then T1.SelectedNode = T1.Nodes(I)
+                If IO.Path.GetPathRoot(path).TrimEnd(IO.Path.DirectorySeparatorChar).ToLower = T1.Nodes(I).Text.ToLower Then T1.SelectedNode = T1.Nodes(I)
             Next
 
-            Paths = Split(path, "\")
+            Paths = path.Split("\", IO.Path.DirectorySeparatorChar)
             For I = 0 To Paths.Length - 1
                 If I = Paths.Length - 1 Then FastGo = False
                 Dim j As Integer
@@ -543,7 +543,7 @@ ErrHandle:
     End Sub
 
     Private Sub T1_AfterExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles T1.AfterExpand
-        getSubFolders(e.Node.FullPath & "\", e.Node)
+        getSubFolders(e.Node.FullPath & IO.Path.DirectorySeparatorChar, e.Node)
     End Sub
 
     ''' <summary>
@@ -916,8 +916,8 @@ ErrHandle:
         Catch ex As Exception
             Cursor = Cursors.Default
         End Try
-        ' Ends with "\" so that file names can be appended directly.
-        path = DirList.selectedPath & "\"
+        ' Ends with the separator so that file names can be appended directly.
+        path = DirList.selectedPath & IO.Path.DirectorySeparatorChar
         Cursor = Cursors.Default
     End Sub
 
@@ -935,7 +935,7 @@ ErrHandle:
     End Sub
 
     Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        path = DirList.selectedPath & "\"
+        path = DirList.selectedPath & IO.Path.DirectorySeparatorChar
         Settings()
     End Sub
 
