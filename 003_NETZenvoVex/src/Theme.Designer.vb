@@ -20,7 +20,7 @@ Partial Class Theme
         '
         Me.MinCmd.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
         Me.MinCmd.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.MinCmd.Location = New System.Drawing.Point(348, 6)
+        Me.MinCmd.Location = New System.Drawing.Point(340, 6)
         Me.MinCmd.Name = "MinCmd"
         Me.MinCmd.Size = New System.Drawing.Size(32, 27)
         Me.MinCmd.TabStop = False
@@ -31,7 +31,7 @@ Partial Class Theme
         '
         Me.MaxCmd.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right
         Me.MaxCmd.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.MaxCmd.Location = New System.Drawing.Point(382, 6)
+        Me.MaxCmd.Location = New System.Drawing.Point(374, 6)
         Me.MaxCmd.Name = "MaxCmd"
         Me.MaxCmd.Size = New System.Drawing.Size(32, 27)
         Me.MaxCmd.TabStop = False
