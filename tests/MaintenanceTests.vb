@@ -17,8 +17,7 @@ Public Class MaintenanceTests
     ''' An empty images table, a folder of pictures, and the window shown and activated.
     ''' </summary>
     Public Sub New()
-        Dim db As New ADODB.Connection
-        db.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\ImagesDB.mdb;")
+        Dim db As ADODB.Connection = OpenDatabase()
         db.Execute("Delete * from images")
         db.Close()
         IO.Directory.CreateDirectory(Pics)
@@ -98,15 +97,22 @@ Public Class MaintenanceTests
         Invoke(Main.DataAddCmd, "OnClick")
     End Sub
 
+    Private Function Listed(ByVal name As String) As ListViewItem
+        Return Main.L2.Items.Cast(Of ListViewItem).First(Function(i) i.Text = name)
+    End Function
+
     Private Sub ShowRecord(ByVal name As String)
-        Dim item As ListViewItem = Main.L2.Items.Cast(Of ListViewItem).First(Function(i) i.Text = name)
-        Main.L2.FocusedItem = item
+        Main.L2.FocusedItem = Listed(name)
         Invoke(Main.L2, "OnClick")
     End Sub
 
+    Private Shared Function OpenDatabase() As ADODB.Connection
+        OpenDatabase = New ADODB.Connection
+        OpenDatabase.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\ImagesDB.mdb;")
+    End Function
+
     Private Function Count(ByVal where As String) As Integer
-        Dim db As New ADODB.Connection, rs As New ADODB.Recordset
-        db.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\ImagesDB.mdb;")
+        Dim db As ADODB.Connection = OpenDatabase(), rs As New ADODB.Recordset
         rs.Open("Select * from images where " & where, db, 1, 3)
         Count = rs.RecordCount
         db.Close()
@@ -150,8 +156,8 @@ Public Class MaintenanceTests
         Add("ライス", "tall", "tall.png")
         Invoke(Main.RaisuListCmd, "OnClick")
         Assert.True(DemoSlideShowTests.WaitFor(Function() Main.L2.Items.Cast(Of ListViewItem).All(Function(i) i.ImageIndex >= 0), 5000))
-        Dim wide As Bitmap = CType(Main.im1.Images(Main.L2.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "wide").ImageIndex), Bitmap)
-        Dim tall As Bitmap = CType(Main.im1.Images(Main.L2.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "tall").ImageIndex), Bitmap)
+        Dim wide As Bitmap = CType(Main.im1.Images(Listed("wide").ImageIndex), Bitmap)
+        Dim tall As Bitmap = CType(Main.im1.Images(Listed("tall").ImageIndex), Bitmap)
         Assert.Equal(Color.Red.ToArgb(), wide.GetPixel(20, 80).ToArgb())
         Assert.NotEqual(Color.Red.ToArgb(), wide.GetPixel(80, 20).ToArgb())
         Assert.Equal(Color.Blue.ToArgb(), tall.GetPixel(80, 20).ToArgb())
