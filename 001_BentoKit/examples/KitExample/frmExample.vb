@@ -15,6 +15,9 @@ Public Class frmExample
 
     Public Sub New()
         Text = "BentoKit example"
+        ' No border, as 003's window: under Mono each NativeWindow that dirList and fileList hook onto
+        ' the form adds a border's width again to the form's client offset.
+        FormBorderStyle = FormBorderStyle.None
         ClientSize = New Size(760, 460)
         Dim picture As String = IO.Path.Combine(Application.StartupPath, "bento.png")
 
@@ -46,5 +49,8 @@ Public Class frmExample
         Dim folders As New dirList With {.Location = New Point(400, 60), .Size = New Size(340, 180)}
         Dim files As New fileList With {.Location = New Point(400, 250), .Size = New Size(340, 190)}
         Controls.AddRange({header, save, label, surface, folders, files})
+        ' Mono drops what the label's first paint draws, since that paint resizes the label and sets
+        ' its Region, so it is painted again once the form shows.
+        AddHandler Shown, Sub() label.Refresh()
     End Sub
 End Class
