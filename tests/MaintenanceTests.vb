@@ -128,6 +128,17 @@ Public Class MaintenanceTests
     End Sub
 
     <Fact>
+    Public Sub ThemeMaxButtonMaximizesTheWindowAndRestoresIt()
+        Dim normal As Rectangle = Main.Bounds
+        Invoke(Main.Theme.MaxCmd, "OnClick")
+        Assert.Equal(Screen.FromControl(Main).WorkingArea, Main.Bounds)
+        Assert.True(Main.Region.IsVisible(1100, 700))
+        Invoke(Main.Theme.MaxCmd, "OnClick")
+        Assert.Equal(normal, Main.Bounds)
+        Assert.False(Main.Region.IsVisible(1100, 700))
+    End Sub
+
+    <Fact>
     Public Sub AddedRecordsAreListedByCategoryWithThumbnailsAndCount()
         Add("弁当箱", "wide", "wide.png")
         Add("弁当箱", "tall", "tall.png")

@@ -76,8 +76,23 @@ Public Class Theme
         FindForm().WindowState = FormWindowState.Minimized
     End Sub
 
+    ''' <summary>
+    ''' The form's bounds before the Theme maximized it, empty while it is not maximized. The Theme
+    ''' sizes the form itself: Mono reads WindowState back as Normal while the window manager holds
+    ''' a form maximized, and then never restores it.
+    ''' </summary>
+    Private NormalBounds As Rectangle
+
     Private Sub MaxCmd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MaxCmd.Click
         Dim f As Form = FindForm()
-        f.WindowState = If(f.WindowState = FormWindowState.Maximized, FormWindowState.Normal, FormWindowState.Maximized)
+        If NormalBounds.IsEmpty Then
+            NormalBounds = f.Bounds
+            f.Bounds = Screen.FromControl(f).WorkingArea
+        Else
+            f.Bounds = NormalBounds
+            NormalBounds = Rectangle.Empty
+        End If
+        Size = f.ClientSize
+        SethWndRgn(f)
     End Sub
 End Class

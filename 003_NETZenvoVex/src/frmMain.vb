@@ -558,7 +558,7 @@ ErrHandle:
         Dim Stm As ADODB.Stream
 
         F = New System.IO.FileStream(L2.FocusedItem.SubItems.Item(4).Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-        Picture.Image = Image.FromStream(F)
+        Picture.Image = New Bitmap(Image.FromStream(F))
         F.Close()
         Picture.Refresh()
 
@@ -927,7 +927,7 @@ ErrHandle:
         Picture.SizeMode = PictureBoxSizeMode.AutoSize
 
         Try
-            Picture.Image = System.Drawing.Image.FromFile(path & FileList.SelectedItems(0).Text & FileList.SelectedItems(0).SubItems(1).Text)
+            Picture.Image = New Bitmap(System.Drawing.Image.FromFile(path & FileList.SelectedItems(0).Text & FileList.SelectedItems(0).SubItems(1).Text))
         Catch ex As Exception
         End Try
 
