@@ -3,8 +3,10 @@
  * Each program's App.config maps the DLL names it declares to this library with <dllmap>.
  *   kernel32: GetPrivateProfileStringA, WritePrivateProfileStringA (real INI files)
  *   shell32:  SHGetFileInfo (a blank 16x16 icon and the display name computed from the path)
- *   user32:   SendMessageA (handed to Mono's Windows Forms), ReleaseCapture
+ *   user32:   SendMessageA (handed to Mono's Windows Forms; a press on the caption moves the window),
+ *             ReleaseCapture (lets go of the mouse that Mono's Windows Forms holds)
  */
+#include <X11/Xlib.h>
 #include <ctype.h>
 #include <dlfcn.h>
 #include <stdint.h>
@@ -199,7 +201,8 @@ void *SHGetFileInfo(const char *path, unsigned attributes, SHFILEINFO *psfi, uns
 
 /* Mono's embedding API, resolved from the running mono process. */
 void *mono_domain_get(void);
-void *mono_thread_attach(void *domain);
+void *mono_threads_attach_coop(void *domain, void **dummy);
+void mono_threads_detach_coop(void *cookie, void **dummy);
 void *mono_assembly_load_with_partial_name(const char *name, int *status);
 void *mono_assembly_get_image(void *assembly);
 void *mono_class_from_name(void *image, const char *name_space, const char *name);
@@ -207,26 +210,83 @@ void *mono_class_get_method_from_name(void *klass, const char *name, int param_c
 void *mono_runtime_invoke(void *method, void *obj, void **params, void **exc);
 void *mono_object_unbox(void *obj);
 
+/* A static method of System.Windows.Forms.XplatUI; called only between attach_coop and detach_coop. */
+static void *xplatui(const char *name, int param_count)
+{
+    int status;
+    void *assembly = mono_assembly_load_with_partial_name("System.Windows.Forms", &status);
+    void *klass = assembly ? mono_class_from_name(mono_assembly_get_image(assembly), "System.Windows.Forms", "XplatUI") : NULL;
+    return klass ? mono_class_get_method_from_name(klass, name, param_count) : NULL;
+}
+
+/* While the left button is down, has the window manager move the top-level window that holds
+   'window' (an X window under Mono) with the pointer until the button is released. */
+static void move_with_pointer(Window window)
+{
+    Display *display = XOpenDisplay(NULL);
+    Window root, parent, child, *children;
+    Atom wm_state, type;
+    int x, y, wx, wy, format;
+    unsigned int count, mask;
+    unsigned long items, after;
+    unsigned char *data;
+    XEvent event;
+    if (!display) return;
+    wm_state = XInternAtom(display, "WM_STATE", False);
+    if (XQueryPointer(display, DefaultRootWindow(display), &root, &child, &x, &y, &wx, &wy, &mask) && (mask & Button1Mask)) {
+        /* The window manager marks the windows it manages with WM_STATE. */
+        while (window != root) {
+            data = NULL;
+            type = None;
+            XGetWindowProperty(display, window, wm_state, 0, 0, False, AnyPropertyType, &type, &format, &items, &after, &data);
+            if (data) XFree(data);
+            if (type != None || !XQueryTree(display, window, &root, &parent, &children, &count)) break;
+            if (children) XFree(children);
+            window = parent;
+        }
+        if (window != root) {
+            memset(&event, 0, sizeof event);
+            event.xclient.type = ClientMessage;
+            event.xclient.window = window;
+            event.xclient.message_type = XInternAtom(display, "_NET_WM_MOVERESIZE", False);
+            event.xclient.format = 32;
+            event.xclient.data.l[0] = x;
+            event.xclient.data.l[1] = y;
+            event.xclient.data.l[2] = 8; /* move */
+            event.xclient.data.l[3] = 1; /* left button */
+            event.xclient.data.l[4] = 1; /* from an application */
+            XSendEvent(display, root, False, SubstructureRedirectMask | SubstructureNotifyMask, &event);
+        }
+    }
+    XCloseDisplay(display);
+}
+
 /* Hands the message to System.Windows.Forms.XplatUI.SendMessage, so every NativeWindow on hwnd sees it. */
 intptr_t SendMessageA(intptr_t hwnd, int msg, int wParam, intptr_t lParam)
 {
     static void *method;
-    intptr_t wide = wParam;
-    void *args[4] = { &hwnd, &msg, &wide, &lParam }, *exc = NULL, *result;
+    intptr_t wide = wParam, answer = 0;
+    void *args[4] = { &hwnd, &msg, &wide, &lParam }, *exc = NULL, *result, *cookie, *dummy;
     if (!hwnd) return 0;
-    mono_thread_attach(mono_domain_get());
-    if (!method) {
-        int status;
-        void *assembly = mono_assembly_load_with_partial_name("System.Windows.Forms", &status);
-        void *klass = assembly ? mono_class_from_name(mono_assembly_get_image(assembly), "System.Windows.Forms", "XplatUI") : NULL;
-        method = klass ? mono_class_get_method_from_name(klass, "SendMessage", 4) : NULL;
-        if (!method) return 0;
+    cookie = mono_threads_attach_coop(mono_domain_get(), &dummy);
+    if (!method) method = xplatui("SendMessage", 4);
+    if (method) {
+        result = mono_runtime_invoke(method, NULL, args, &exc);
+        if (result && !exc) answer = *(intptr_t *)mono_object_unbox(result);
     }
-    result = mono_runtime_invoke(method, NULL, args, &exc);
-    return result && !exc ? *(intptr_t *)mono_object_unbox(result) : 0;
+    mono_threads_detach_coop(cookie, &dummy);
+    if (msg == 0xA1 /* WM_NCLBUTTONDOWN */ && wParam == 2 /* HTCAPTION */) move_with_pointer((Window)hwnd);
+    return answer;
 }
 
 int ReleaseCapture(void)
 {
+    static void *method;
+    intptr_t none = 0;
+    void *args[1] = { &none }, *exc = NULL, *cookie, *dummy;
+    cookie = mono_threads_attach_coop(mono_domain_get(), &dummy);
+    if (!method) method = xplatui("UngrabWindow", 1);
+    if (method) mono_runtime_invoke(method, NULL, args, &exc);
+    mono_threads_detach_coop(cookie, &dummy);
     return 1;
 }
