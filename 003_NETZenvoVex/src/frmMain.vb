@@ -238,7 +238,9 @@ ErrHandle:
         N.Nodes.Clear()
 
         Do While Fname <> ""
-            Attrib = GetAttr(Path & Fname)
+            ' An entry removed since Dir listed it counts as no folder, where GetAttr would raise
+            ' and end the listing.
+            Attrib = If(IO.Directory.Exists(Path & Fname), FileAttribute.Directory, FileAttribute.Normal)
             If (Attrib And FileAttribute.Directory) <> 0 Then
                 N.Nodes.Add(Fname)
                 If once Then Exit Do
