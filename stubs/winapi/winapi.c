@@ -220,19 +220,23 @@ static void *xplatui(const char *name, int param_count)
 }
 
 /* While the left button is down, has the window manager move the top-level window that holds
-   'window' (an X window under Mono) with the pointer until the button is released. */
+   'window' (an X window under Mono) with the pointer until the button is released. The display is
+   opened once, since the programs send this on every mouse move over the form. */
 static void move_with_pointer(Window window)
 {
-    Display *display = XOpenDisplay(NULL);
+    static Display *display;
+    static Atom wm_state;
     Window root, parent, child, *children;
-    Atom wm_state, type;
+    Atom type;
     int x, y, wx, wy, format;
     unsigned int count, mask;
     unsigned long items, after;
     unsigned char *data;
     XEvent event;
-    if (!display) return;
-    wm_state = XInternAtom(display, "WM_STATE", False);
+    if (!display) {
+        if (!(display = XOpenDisplay(NULL))) return;
+        wm_state = XInternAtom(display, "WM_STATE", False);
+    }
     if (XQueryPointer(display, DefaultRootWindow(display), &root, &child, &x, &y, &wx, &wy, &mask) && (mask & Button1Mask)) {
         /* The window manager marks the windows it manages with WM_STATE. */
         while (window != root) {
@@ -256,9 +260,9 @@ static void move_with_pointer(Window window)
             event.xclient.data.l[3] = 1; /* left button */
             event.xclient.data.l[4] = 1; /* from an application */
             XSendEvent(display, root, False, SubstructureRedirectMask | SubstructureNotifyMask, &event);
+            XFlush(display);
         }
     }
-    XCloseDisplay(display);
 }
 
 /* Hands the message to System.Windows.Forms.XplatUI.SendMessage, so every NativeWindow on hwnd sees it. */
