@@ -338,6 +338,13 @@ Partial Public Class MyButton
 
         End Select
 
+        fillBrush1.Dispose()
+        fillBrush2.Dispose()
+        fillBrush3.Dispose()
+        fillBrush4.Dispose()
+        fillBrush5.Dispose()
+        sf.Dispose()
+
     End Sub
 
     ''' <summary>

@@ -62,8 +62,9 @@ Public Partial Class TransparentLabel
             End If
             Dim bmp As New Bitmap(Width, Height)
             Dim g As Graphics = Graphics.FromImage(bmp)
-            g.FillRectangle(New SolidBrush(Color.DeepPink), New Rectangle(0, 0, Width, Height))
-            g.DrawString(Txt, Font, New SolidBrush(ForeColor), 0, 0)
+            Dim keyBrush As New SolidBrush(Color.DeepPink), textBrush As New SolidBrush(ForeColor)
+            g.FillRectangle(keyBrush, New Rectangle(0, 0, Width, Height))
+            g.DrawString(Txt, Font, textBrush, 0, 0)
             Dim gp As New GraphicsPath
             For X As Int16 = 0 To Width - 1
                 For Y As Int16 = 0 To Height - 1
@@ -76,11 +77,22 @@ Public Partial Class TransparentLabel
             Next
             ' The Region already limits output to the letter shapes, so a solid ForeColor fill
             ' shows them at full colour.
-            g.FillRectangle(New SolidBrush(ForeColor), New Rectangle(0, 0, Width, Height))
+            g.FillRectangle(textBrush, New Rectangle(0, 0, Width, Height))
             e.Graphics.DrawImage(bmp, 0, 0)
             Dim reg As New Region(New Rectangle(0, 0, Width, Height))
             reg.Exclude(gp)
-            Region = reg
+            ' A new Region repaints the label, so it is set only when the text's shape has changed;
+            ' the Region it replaces is disposed.
+            If Region IsNot Nothing AndAlso Region.Equals(reg, e.Graphics) Then
+                reg.Dispose()
+            Else
+                Dim oldRegion As Region = Region
+                Region = reg
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
+            End If
+            keyBrush.Dispose()
+            textBrush.Dispose()
+            gp.Dispose()
             bmp.Dispose()
             g.Dispose()
         Catch
@@ -88,6 +100,7 @@ Public Partial Class TransparentLabel
     End Sub
 
     Protected Overrides Sub OnForeColorChanged(ByVal e As System.EventArgs)
+        MyBase.OnForeColorChanged(e)
         Refresh()
     End Sub
 

@@ -50,9 +50,9 @@ Namespace GraphicObjects
 			Public Overrides Function GetImage() as Image
 				Try
 					If m_Image is Nothing Then
-						Dim f as IO.FileStream = New IO.FileStream(m_ImagePath, IO.FileMode.Open, IO.FileAccess.Read)
-						m_Image = Image.FromStream(f)
-						f.Close()
+						' The file is read into memory and closed at once, also when its data is not
+						' an image; the image keeps the memory stream it needs for its lifetime.
+						m_Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(m_ImagePath)))
 					End If
 
 					Return m_Image
@@ -95,6 +95,7 @@ Namespace GraphicObjects
 				End If
 
 				g.EndContainer(gc)
+				gm.Dispose()
 			End Sub
 
     End Class

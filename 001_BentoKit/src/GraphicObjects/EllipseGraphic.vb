@@ -62,15 +62,19 @@ Public Class EllipseGraphic : Inherits ShapeGraphic
         Dim rect As New Rectangle(X, Y, Width, Height)
 
         If Fill Then
-            g.FillEllipse(New SolidBrush(FillColor), rect)
+            Using brush As New SolidBrush(FillColor)
+                g.FillEllipse(brush, rect)
+            End Using
         End If
 
         Dim pen As New Pen(LineColor, LineWidth)
 
         g.DrawEllipse(pen, rect)
+        pen.Dispose()
 
         ' Restore graphic state
         g.EndContainer(pState)
+        mSave.Dispose()
     End Sub
 
 End Class

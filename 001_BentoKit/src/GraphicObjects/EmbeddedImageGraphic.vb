@@ -91,6 +91,7 @@ Namespace GraphicObjects
 				End If
 
 				g.EndContainer(gc)
+				gm.Dispose()
         End Sub
 
     End Class

@@ -44,7 +44,10 @@ Public Class LineGraphic
 				selectionPathMatrix.RotateAt(Me.Rotation, new PointF(X,Y), System.Drawing.Drawing2D.MatrixOrder.Append)
 				selectionPath.Transform(selectionPathMatrix)
 				
-				Return selectionPath.IsOutlineVisible(pt, pen)
+				HitTest = selectionPath.IsOutlineVisible(pt, pen)
+				pen.Dispose()
+				selectionPathMatrix.Dispose()
+				selectionPath.Dispose()
 			End Function
 			
 			Public Function GetStartPosition() as Point
@@ -91,8 +94,10 @@ Public Class LineGraphic
 
 				Dim ln As Pen = New Pen(LineColor, LineWidth)
 				g.DrawLine(ln, X, Y, X + Width, Y + Height)
+				ln.Dispose()
 
 				g.EndContainer(gc)
+				gm.Dispose()
 			End Sub
 
 

@@ -53,14 +53,18 @@ Namespace GraphicObjects
 	
 				Dim rect as Rectangle = new Rectangle(X,Y,Width,Height)
 				if Me.Fill Then
-					g.FillRectangle(New SolidBrush(Me.FillColor), rect)	
+					Using brush as New SolidBrush(Me.FillColor)
+						g.FillRectangle(brush, rect)
+					End Using
 				End If
 
 				' draw outlines
 				Dim ln As Pen = New Pen(LineColor, LineWidth)
 				g.DrawRectangle(ln, rect)
+				ln.Dispose()
 
 				g.EndContainer(gc)
+				gm.Dispose()
 
 				
 			End Sub
