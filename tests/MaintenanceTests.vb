@@ -152,10 +152,47 @@ Public Class MaintenanceTests
         Assert.True(DemoSlideShowTests.WaitFor(Function() Main.im1.Images.Count = 2, 5000))
 
         Invoke(Main.OkazuListCmd, "OnClick")
+        Assert.Equal(IO.Directory.GetLogicalDrives().Length, Main.T1.Nodes.Count)
         Assert.Equal("kara'age", Main.L2.Items(0).Text)
         ShowRecord("kara'age")
         Assert.Equal({"おかず", "kara'age", "350", "480"}, {Main.syurui.Text, Main.txtName.Text, Main.txtCal.Text, Main.txtTanka.Text})
         Assert.NotNull(Main.Picture.Image)
+    End Sub
+
+    <Fact>
+    Public Sub ClickOnARecordWithoutAReadablePictureShowsItsFieldsAndNoPicture()
+        Dim bad As String = IO.Path.Combine(Pics, "bad.png")
+        IO.File.WriteAllText(bad, "no picture")
+        Add("弁当箱", "wide", "wide.png")
+        Add("弁当箱", "bad", "bad.png", cal:="120")
+        IO.File.Delete(bad)
+        Invoke(Main.BentoListCmd, "OnClick")
+        ShowRecord("bad")
+        Assert.Equal({"bad", "120"}, {Main.txtName.Text, Main.txtCal.Text})
+        Assert.Null(Main.Picture.Image)
+    End Sub
+
+    ''' <summary>
+    ''' Picking a folder in the tree lists a thumbnail for each of its pictures, whatever the last
+    ''' category held, and an empty folder lists nothing, with no error.
+    ''' </summary>
+    <Fact>
+    Public Sub TreeListsEachPictureOfTheFolderAndAnEmptyFolderQuietly()
+        Dim three As String = IO.Path.Combine(Application.StartupPath, "three")
+        Dim empty As String = IO.Path.Combine(Application.StartupPath, "empty")
+        IO.Directory.CreateDirectory(three)
+        IO.Directory.CreateDirectory(empty)
+        For Each name As String In {"a.png", "b.png", "c.png"}
+            IO.File.Copy(IO.Path.Combine(Pics, "wide.png"), IO.Path.Combine(three, name), True)
+        Next
+        Add("弁当箱", "wide", "wide.png")
+        Invoke(Main.BentoListCmd, "OnClick")
+        Main.GotoPath(three)
+        Assert.True(DemoSlideShowTests.WaitFor(Function() Main.im1.Images.Count = 3, 5000))
+        Main.GotoPath(empty)
+        Assert.Equal(empty, Main.GPath.Replace("\", IO.Path.DirectorySeparatorChar))
+        Assert.Empty(Main.L2.Items)
+        Assert.Empty(Messages)
     End Sub
 
     ''' <summary>
@@ -181,17 +218,25 @@ Public Class MaintenanceTests
         Add("弁当箱", "", "wide.png")
         Add("弁当箱", "wide", "wide.png", cal:="")
         Add("弁当箱", "wide", "wide.png", tanka:="")
+        Add("弁当箱", "wide", "wide.png", tanka:="abc")
         Add("弁当箱", "wide", "wide.png")
         Add("弁当箱", "WIDE", "tall.png")
         Add("ライス", "wide", "tall.png")
-        Assert.Equal({"種類が指定されていません。", "名称が入力されていません。", "カロリーが入力されていません。", "単価が入力されていません。", "名称が既に登録されています。"}, Messages)
+        Assert.Equal({"種類が指定されていません。", "名称が入力されていません。", "カロリーが入力されていません。", "単価が入力されていません。", "単価が入力されていません。", "名称が既に登録されています。"}, Messages)
         Assert.Equal(1, Count("category = 'BENTO'"))
         Assert.Equal(1, Count("category = 'RAISU'"))
+
+        Main.FileList.SelectedItems.Clear()
+        Main.txtName.Text = "no file"
+        Invoke(Main.DataAddCmd, "OnClick")
+        Assert.Equal(7, Messages.Count)
+        Assert.Equal(0, Count("FileName = 'no file'"))
     End Sub
 
     <Fact>
     Public Sub ChangeRewritesTheRecordAndRefusesEachEmptyField()
         Add("弁当箱", "wide", "wide.png")
+        Add("ライス", "wide", "wide.png")
         Invoke(Main.BentoListCmd, "OnClick")
         ShowRecord("wide")
         For Each field As Control In {Main.syurui, Main.txtName, Main.txtCal, Main.txtTanka}
@@ -200,12 +245,15 @@ Public Class MaintenanceTests
             Invoke(Main.DataUpdateCmd, "OnClick")
             field.Text = kept
         Next
-        Assert.Equal({"種類が指定されていません。", "名称が入力されていません。", "カロリーが入力されていません。", "単価が入力されていません。"}, Messages)
+        Main.txtCal.Text = "abc"
+        Invoke(Main.DataUpdateCmd, "OnClick")
+        Assert.Equal({"種類が指定されていません。", "名称が入力されていません。", "カロリーが入力されていません。", "単価が入力されていません。", "カロリーが入力されていません。"}, Messages)
 
         Main.txtName.Text = "big"
         Main.txtCal.Text = "900"
         Invoke(Main.DataUpdateCmd, "OnClick")
         Assert.Equal(1, Count("FileName = 'big' and Cal = 900 and Tanka = 480"))
+        Assert.Equal(1, Count("category = 'RAISU' and FileName = 'wide'"))
         Assert.Equal("big", Main.L2.Items(0).Text)
     End Sub
 
@@ -221,14 +269,17 @@ Public Class MaintenanceTests
     End Sub
 
     ''' <summary>
-    ''' Moving the mouse over the body sends the window-drag message (WM_NCLBUTTONDOWN on the
-    ''' caption) to the form.
+    ''' Moving the mouse over the body with the left button down sends the window-drag message
+    ''' (WM_NCLBUTTONDOWN on the caption) to the form; moving it with no button down does not.
     ''' </summary>
     <Fact>
     Public Sub MovingOverTheBodySendsTheDragMessage()
         Dim spy As New MessageSpy(Main.Handle)
+        Invoke(Main, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, 10, 0))
+        Dim hovering As Integer = spy.Received(&HA1).Count()
         Invoke(Main, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 10, 10, 0))
         spy.ReleaseHandle()
+        Assert.Equal(0, hovering)
         Assert.Contains(New IntPtr(2), spy.Received(&HA1))
     End Sub
 
@@ -252,7 +303,12 @@ Public Class MaintenanceTests
 
     <Fact>
     Public Sub FileListFollowsTheFolderPickedInDirList()
+        Dim loose As New Panel
+        loose.Controls.AddRange({New dirList, New fileList, New driveList})
+
         Dim host As New Form, folders As New dirList, files As New fileList
+        files.filter = "*.png"
+        Assert.Equal({"dpi300.png"}, files.Items.Cast(Of String))
         host.Controls.Add(folders)
         host.Controls.Add(files)
         host.Show()

@@ -132,6 +132,9 @@ Public Class GradiantButton
         ' and is cut off on both sides.
         TextSize = e.Graphics.MeasureString(_Text, textFont)
         e.Graphics.DrawString(_Text, textFont, PshBrush, System.Convert.ToInt32(Me.Width / 2) - System.Convert.ToInt32(TextSize.Width / 2), System.Convert.ToInt32(Me.Height / 2) - System.Convert.ToInt32(TextSize.Height / 2))
+        myBrush_Hover.Dispose()
+        myBrush.Dispose()
+        PshBrush.Dispose()
     End Sub
 
     ''' <summary>

@@ -60,15 +60,25 @@ Public Class dirList
 
     ''' <summary>
     ''' The containing form's handle is only found once the control is sited; notifications go to it
-    ''' and driveMsgHandler is built on it.
+    ''' and driveMsgHandler is built on it. A tree put in a container that is not on a form yet finds
+    ''' no form, and then sends and receives no folder messages.
     ''' </summary>
     Protected Overloads Overrides Sub InitLayout()
         Dim p As Form = FindForm()
-        _parentFormHandle = p.Handle
+        If msgHandler IsNot Nothing Then msgHandler.ReleaseHandle()
+        If p IsNot Nothing Then
+            _parentFormHandle = p.Handle
 
-        msgHandler = New driveMsgHandler(parentFormHandle)
+            msgHandler = New driveMsgHandler(parentFormHandle)
+        End If
 
         MyBase.InitLayout()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The hook on the form's window goes with the control.
+        If disposing AndAlso msgHandler IsNot Nothing Then msgHandler.ReleaseHandle()
+        MyBase.Dispose(disposing)
     End Sub
 
     Private Overloads Sub Fill(Optional ByVal dirNode As TreeNode = Nothing)
@@ -140,9 +150,14 @@ Public Class dirList
 
         For Each n As TreeNode In startNodes
 
-            ' Prefix match on full paths: for C:\Docs\A, C:\Docs is expanded first, which loads
-            ' its children, then C:\Docs\A is selected.
-            If path.StartsWith(n.Name) Then
+            ' Prefix match on full paths, up to a separator: for C:\Docs\A, C:\Docs is expanded first,
+            ' and not a sibling C:\Doc. Its children are loaded here, since Expand loads them only
+            ' once the tree has a window; then C:\Docs\A is selected.
+            If (path & IO.Path.DirectorySeparatorChar).StartsWith(n.Name & IO.Path.DirectorySeparatorChar) Then
+                If n.GetNodeCount(False) > 0 AndAlso n.Nodes(0).Text = "*" Then
+                    n.Nodes.Clear()
+                    Fill(n)
+                End If
                 n.Expand()
                 n.EnsureVisible()
                 SelectedNode = n

@@ -53,8 +53,8 @@ Public Class driveList
 
         Dim parentForm As Form = Me.FindForm()
         ' The parent form is only reachable once the control is sited, so its handle is
-        ' captured here rather than in New.
-        _parentFormHandle = parentForm.Handle
+        ' captured here rather than in New; in a container not on a form yet, it stays zero.
+        If parentForm IsNot Nothing Then _parentFormHandle = parentForm.Handle
         MyBase.InitLayout()
 
     End Sub

@@ -40,6 +40,12 @@ Public Class fileList
         End Get
         Set(ByVal value As String)
             _filter = value
+            ' The list is made again with the new patterns.
+            Items.Clear()
+            Try
+                Items.AddRange(Array.ConvertAll(My.Computer.FileSystem.GetFiles(selectedPath, FileIO.SearchOption.SearchTopLevelOnly, filter.Split("|")).ToArray, Function(f) IO.Path.GetFileName(f)))
+            Catch
+            End Try
         End Set
     End Property
 
@@ -63,13 +69,24 @@ Public Class fileList
     Protected Overrides Sub InitLayout()
 
         Dim parentForm As Form = Me.FindForm()
-        _parentFormHandle = parentForm.Handle
+        If msgHandler IsNot Nothing Then msgHandler.ReleaseHandle()
+        ' A list put in a container that is not on a form yet finds no form, and then gets no
+        ' folder messages.
+        If parentForm IsNot Nothing Then
+            _parentFormHandle = parentForm.Handle
 
-        ' Hooks the parent form's handle, so folder messages sent to the form refill this list.
-        msgHandler = New dirMsgHandler(parentFormHandle)
+            ' Hooks the parent form's handle, so folder messages sent to the form refill this list.
+            msgHandler = New dirMsgHandler(parentFormHandle)
+        End If
         removeDuds()
         MyBase.InitLayout()
 
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The hook on the form's window goes with the control.
+        If disposing AndAlso msgHandler IsNot Nothing Then msgHandler.ReleaseHandle()
+        MyBase.Dispose(disposing)
     End Sub
 
     Private Sub removeDuds()

@@ -10,6 +10,10 @@ Public Class frmMain
     Private Searching As Boolean
     Private last_Foldr_Index As Integer
     ''' <summary>
+    ''' The item that Timer2_Tick loads next in list order; ClearAll starts it again at 0.
+    ''' </summary>
+    Private LI As Integer
+    ''' <summary>
     ''' Indexed by ListViewItem.Index; True once that item's thumbnail has been tried.
     ''' </summary>
     Private Loaded() As Boolean
@@ -122,6 +126,8 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+        ' The window is dragged only while the left button is held down.
+        If e.Button <> MouseButtons.Left Then Exit Sub
         Call ReleaseCapture()
         Call SendMessage(Me.Handle.ToInt32, &HA1, 2, 0)
     End Sub
@@ -204,6 +210,8 @@ Public Class frmMain
 
         Kyokugen = IO.Directory.GetLogicalDrives
         Dim I As Integer
+        ' The drives are added again for each listing, so the ones of the last listing go first.
+        T1.Nodes.Clear()
         For I = 0 To UBound(Kyokugen)
             ' The root without its separator, for example "C:", becomes the drive node text that
             ' GotoPath matches.
@@ -241,7 +249,8 @@ ErrHandle:
             ' An entry removed since Dir listed it counts as no folder, where GetAttr would raise
             ' and end the listing.
             Attrib = If(IO.Directory.Exists(Path & Fname), FileAttribute.Directory, FileAttribute.Normal)
-            If (Attrib And FileAttribute.Directory) <> 0 Then
+            ' "." and ".." name the folder itself and its parent.
+            If (Attrib And FileAttribute.Directory) <> 0 AndAlso Fname <> "." AndAlso Fname <> ".." Then
                 N.Nodes.Add(Fname)
                 If once Then Exit Do
             End If
@@ -257,7 +266,7 @@ ErrHandle:
 
     ''' <summary>
     ''' Dir with ReadOnly returns both normal and read-only files. Loaded is indexed by
-    ''' ListViewItem.Index and gets MaxCnt + 1 entries.
+    ''' ListViewItem.Index and gets an entry for each listed file, and one more.
     ''' </summary>
     Public Sub getFiles(ByVal Path As String)
         On Error GoTo ErrHandle
@@ -270,9 +279,10 @@ ErrHandle:
             Fname = Dir()
         Loop
         Folder_Num = MaxCnt
-        ReDim Loaded(MaxCnt)
+        ReDim Loaded(L2.Items.Count)
 ErrHandle:
-        L2.Items(0).Focused = True
+        ' An empty folder lists nothing to focus.
+        If L2.Items.Count > 0 Then L2.Items(0).Focused = True
     End Sub
 
     Public Sub Add_Drive(ByVal Path As String)
@@ -306,6 +316,7 @@ ErrHandle:
         Folder_Num = 0
         P1.Image = Nothing
         L2.Items.Clear()
+        LI = 0
         ReDim Loaded(1)
     End Sub
     ''' <summary>
@@ -389,8 +400,10 @@ ErrHandle:
 
         If Not P1.Image Is Nothing Then
             If Strech_Image Then
-                PNtl.Brush = GetBrush(THeight, TWidth)
-                G.FillRectangle(PNtl.Brush, 0, 0, THeight, TWidth)
+                Using Br As Brush = GetBrush(THeight, TWidth)
+                    PNtl.Brush = Br
+                    G.FillRectangle(Br, 0, 0, THeight, TWidth)
+                End Using
                 G.DrawRectangle(PN, BRect)
                 G.DrawLine(PNbs, THeight - 1, 0, THeight - 1, TWidth)
                 G.DrawLine(PNbs, 0, TWidth - 1, THeight, TWidth - 1)
@@ -402,6 +415,10 @@ ErrHandle:
             Application.DoEvents()
         End If
         G.Dispose()
+        PN.Dispose()
+        PNts.Dispose()
+        PNtl.Dispose()
+        PNbs.Dispose()
     End Sub
 
     ''' <summary>
@@ -484,9 +501,8 @@ ErrHandle:
         Static Last_Folder As String
 
         If Not Searching Then
-            ' LI is static, so it keeps its place between ticks. It is reset only when GPath
-            ' changes.
-            Static LI As Integer = 0
+            ' LI keeps its place between ticks. It is reset when GPath changes and when the list
+            ' is cleared for a new listing.
 
             Try
                 If GPath <> Last_Folder And Not Searching Then
@@ -560,8 +576,14 @@ ErrHandle:
         Dim Stm As ADODB.Stream
 
         F = New System.IO.FileStream(L2.FocusedItem.SubItems.Item(4).Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-        Picture.Image = New Bitmap(Image.FromStream(F))
-        F.Close()
+        Try
+            Picture.Image = New Bitmap(Image.FromStream(F))
+        Catch ex As Exception
+            ' A file that is not a readable picture shows none; the record's fields still show.
+            Picture.Image = Nothing
+        Finally
+            F.Close()
+        End Try
         Picture.Refresh()
 
         UseLastDir = L2.FocusedItem.SubItems.Item(4).Text
@@ -604,12 +626,13 @@ ErrHandle:
         rs.Close()
         vData.Close()
 
-        Picture.Size = Picture.Image.Size
+        If Picture.Image IsNot Nothing Then Picture.Size = Picture.Image.Size
         Exit Sub
 
     End Sub
 
     Private Sub Theme_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Theme.MouseMove
+        If e.Button <> MouseButtons.Left Then Exit Sub
         Call ReleaseCapture()
         Call SendMessage(Me.Handle.ToInt32, &HA1, 2, 0)
     End Sub
@@ -712,12 +735,13 @@ ErrHandle:
             Exit Sub
         End If
 
-        If txtCal.Text = Nothing Then
+        ' Calories and price must be numbers; an empty field is none.
+        If Not IsNumeric(txtCal.Text) Then
             MsgBox("カロリーが入力されていません。")
             Exit Sub
         End If
 
-        If txtTanka.Text = Nothing Then
+        If Not IsNumeric(txtTanka.Text) Then
             MsgBox("単価が入力されていません。")
             Exit Sub
         End If
@@ -741,6 +765,9 @@ ErrHandle:
         ElseIf syurui.Text = "おかず" Then
             strSQL = "Update images set category = 'OKAZU' , FileName = '" & SqlText(txtName.Text) & "' , cal = " & Str(CDbl(txtCal.Text)) & ", tanka = " & Str(CDbl(txtTanka.Text)) & " where FileName = '" & SqlText(strFileName) & "'"
         End If
+        ' The same name may stand in another category: only the record of the category listed,
+        ' where it was clicked, is changed.
+        strSQL = strSQL & " and category = '" & Choose(FileType, "BENTO", "RAISU", "OKAZU") & "'"
 
         vData.Execute(strSQL, DoneSQL)
 
@@ -772,12 +799,12 @@ ErrHandle:
             Exit Sub
         End If
 
-        If txtCal.Text = Nothing Then
+        If Not IsNumeric(txtCal.Text) Then
             MsgBox("カロリーが入力されていません。")
             Exit Sub
         End If
 
-        If txtTanka.Text = Nothing Then
+        If Not IsNumeric(txtTanka.Text) Then
             MsgBox("単価が入力されていません。")
             Exit Sub
         End If
@@ -812,9 +839,21 @@ ErrHandle:
             Stm = New ADODB.Stream
             Stm.Type = 1
             Stm.Open()
-            ' FileList holds the name without extension in column 0 and the extension in column 1,
-            ' so the two are joined back onto path.
-            Stm.LoadFromFile(path & FileList.SelectedItems(0).Text & FileList.SelectedItems(0).SubItems(1).Text)
+            Try
+                ' FileList holds the name without extension in column 0 and the extension in
+                ' column 1, so the two are joined back onto path.
+                Stm.LoadFromFile(path & FileList.SelectedItems(0).Text & FileList.SelectedItems(0).SubItems(1).Text)
+            Catch ex As Exception
+                ' With no file selected, or one that can't be read, nothing is added, and the
+                ' stream, the new row and the connection are closed.
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Critical Error")
+                Stm.Close()
+                rs.CancelUpdate()
+                rs.Close()
+                vData.Close()
+                Cursor.Current = System.Windows.Forms.Cursors.Default
+                Exit Sub
+            End Try
 
             rs.Fields("BinData").Value = Stm.Read()
             Stm.Close()

@@ -129,6 +129,13 @@ Public Class Recordset
         NewRow = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Drops the row begun by AddNew.
+    ''' </summary>
+    Public Sub CancelUpdate()
+        NewRow = Nothing
+    End Sub
+
     Public Sub Close()
         Rows.Clear()
         NewRow = Nothing
