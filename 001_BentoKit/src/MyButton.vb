@@ -34,9 +34,9 @@ Partial Public Class MyButton
     Private _HoverColor2 As Color = Color.Azure
     Private _ClickColor1 As Color = Color.Azure
     Private _ClickColor2 As Color = Color.SkyBlue
-    Private _BorderColor1 As Color = Color.Black
-    Private _BorderColor2 As Color = Color.Blue
-    Private _FontColor2 As Color = Color.Black
+    Private _BorderColor As Color = Color.Black
+    Private _BorderFocusColor As Color = Color.Blue
+    Private _FontHoverColor As Color = Color.Black
 
     ''' <summary>
     ''' The Font override returns this field, so this font is used both to measure and to draw the
@@ -118,20 +118,20 @@ Partial Public Class MyButton
     ''' </summary>
     Public Property BorderColor() As Color
         Get
-            Return Me._BorderColor1
+            Return Me._BorderColor
         End Get
         Set(ByVal value As Color)
-            Me._BorderColor1 = value
+            Me._BorderColor = value
             Me.Invalidate()
         End Set
     End Property
 
     Public Property BorderFocusColor() As Color
         Get
-            Return Me._BorderColor2
+            Return Me._BorderFocusColor
         End Get
         Set(ByVal value As Color)
-            Me._BorderColor2 = value
+            Me._BorderFocusColor = value
             Me.Invalidate()
         End Set
     End Property
@@ -142,10 +142,10 @@ Partial Public Class MyButton
     ''' </summary>
     Public Property FontHoverColor() As Color
         Get
-            Return Me._FontColor2
+            Return Me._FontHoverColor
         End Get
         Set(ByVal value As Color)
-            Me._FontColor2 = value
+            Me._FontHoverColor = value
             Me.Invalidate()
         End Set
     End Property
@@ -178,14 +178,14 @@ Partial Public Class MyButton
 
         Dim TextSize As New SizeF
         Dim sf As New StringFormat(StringFormatFlags.NoWrap)
-        Dim _String As String
-        ' All brushes span from y 0 to Height. The third and fourth use one colour at both ends,
+        Dim measuredText As String
+        ' All brushes span from y 0 to Height. The two text brushes use one colour at both ends,
         ' so they paint the caption in a flat colour.
-        Dim fillBrush1 As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._HoverColor1, Me._HoverColor2)
-        Dim fillBrush2 As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._FillColor1, Me._FillColor2)
-        Dim fillBrush3 As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me.ForeColor, Me.ForeColor)
-        Dim fillBrush4 As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._FontColor2, Me._FontColor2)
-        Dim fillBrush5 As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._ClickColor1, Me._ClickColor2)
+        Dim hoverBrush As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._HoverColor1, Me._HoverColor2)
+        Dim normalBrush As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._FillColor1, Me._FillColor2)
+        Dim textBrush As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me.ForeColor, Me.ForeColor)
+        Dim hoverTextBrush As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._FontHoverColor, Me._FontHoverColor)
+        Dim downBrush As Brush = New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Me._ClickColor1, Me._ClickColor2)
 
 
         ' With HotkeyPrefix.Show, the first '&' is not printed and underlines the next character.
@@ -193,8 +193,8 @@ Partial Public Class MyButton
         ' is measured as "Save".
         sf.HotkeyPrefix = System.Drawing.Text.HotkeyPrefix.Show
         If Me.Text.IndexOf("&") <> -1 Then
-            _String = Me.Text.Remove(Me.Text.IndexOf("&"), 1)
-            TextSize = pevent.Graphics.MeasureString(_String, Me.Font)
+            measuredText = Me.Text.Remove(Me.Text.IndexOf("&"), 1)
+            TextSize = pevent.Graphics.MeasureString(measuredText, Me.Font)
         Else
             TextSize = pevent.Graphics.MeasureString(Me.Text, Me.Font)
         End If
@@ -206,30 +206,30 @@ Partial Public Class MyButton
         Select Case Me.TextAlign
             Case ContentAlignment.BottomCenter
                 TextX = Convert.ToInt32(Me.Width / 2) - Convert.ToInt32(TextSize.Width / 2)
-                TextY = Convert.ToInt32(Me.Height) - Convert.ToInt32(TextSize.Height) - 2
+                TextY = Me.Height - Convert.ToInt32(TextSize.Height) - 2
             Case ContentAlignment.BottomLeft
-                TextX = Convert.ToInt32(1)
-                TextY = Convert.ToInt32(Me.Height) - Convert.ToInt32(TextSize.Height) - 2
+                TextX = 1
+                TextY = Me.Height - Convert.ToInt32(TextSize.Height) - 2
             Case ContentAlignment.BottomRight
-                TextX = Convert.ToInt32(Me.Width) - Convert.ToInt32(TextSize.Width)
-                TextY = Convert.ToInt32(Me.Height) - Convert.ToInt32(TextSize.Height) - 2
+                TextX = Me.Width - Convert.ToInt32(TextSize.Width)
+                TextY = Me.Height - Convert.ToInt32(TextSize.Height) - 2
             Case ContentAlignment.MiddleCenter
                 TextX = Convert.ToInt32(Me.Width / 2) - Convert.ToInt32(TextSize.Width / 2)
                 TextY = Convert.ToInt32(Me.Height / 2) - Convert.ToInt32(TextSize.Height / 2)
             Case ContentAlignment.MiddleLeft
-                TextX = Convert.ToInt32(1)
+                TextX = 1
                 TextY = Convert.ToInt32(Me.Height / 2) - Convert.ToInt32(TextSize.Height / 2)
             Case ContentAlignment.MiddleRight
-                TextX = Convert.ToInt32(Me.Width) - Convert.ToInt32(TextSize.Width)
+                TextX = Me.Width - Convert.ToInt32(TextSize.Width)
                 TextY = Convert.ToInt32(Me.Height / 2) - Convert.ToInt32(TextSize.Height / 2)
             Case ContentAlignment.TopCenter
                 TextX = Convert.ToInt32(Me.Width / 2) - Convert.ToInt32(TextSize.Width / 2)
                 TextY = 1
             Case ContentAlignment.TopLeft
-                TextX = Convert.ToInt32(1)
+                TextX = 1
                 TextY = 1
             Case ContentAlignment.TopRight
-                TextX = Convert.ToInt32(Me.Width) - Convert.ToInt32(TextSize.Width)
+                TextX = Me.Width - Convert.ToInt32(TextSize.Width)
                 TextY = 1
         End Select
 
@@ -240,30 +240,30 @@ Partial Public Class MyButton
             Select Case Me.ImageAlign
                 Case ContentAlignment.BottomCenter
                     ImageX = Convert.ToInt32(Me.Width / 2) - Convert.ToInt32(Me.Image.Width / 2)
-                    ImageY = Convert.ToInt32(Me.Height) - Convert.ToInt32(Me.Image.Height) - 5
+                    ImageY = Me.Height - Me.Image.Height - 5
                 Case ContentAlignment.BottomLeft
-                    ImageX = Convert.ToInt32(5)
-                    ImageY = Convert.ToInt32(Me.Height) - Convert.ToInt32(Me.Image.Height) - 5
+                    ImageX = 5
+                    ImageY = Me.Height - Me.Image.Height - 5
                 Case ContentAlignment.BottomRight
-                    ImageX = Convert.ToInt32(Me.Width) - Convert.ToInt32(Me.Image.Width) - 5
-                    ImageY = Convert.ToInt32(Me.Height) - Convert.ToInt32(Me.Image.Height) - 5
+                    ImageX = Me.Width - Me.Image.Width - 5
+                    ImageY = Me.Height - Me.Image.Height - 5
                 Case ContentAlignment.MiddleCenter
                     ImageX = Convert.ToInt32(Me.Width / 2) - Convert.ToInt32(Me.Image.Width / 2)
                     ImageY = Convert.ToInt32(Me.Height / 2) - Convert.ToInt32(Me.Image.Height / 2)
                 Case ContentAlignment.MiddleLeft
-                    ImageX = Convert.ToInt32(5)
+                    ImageX = 5
                     ImageY = Convert.ToInt32(Me.Height / 2) - Convert.ToInt32(Me.Image.Height / 2)
                 Case ContentAlignment.MiddleRight
-                    ImageX = Convert.ToInt32(Me.Width) - Convert.ToInt32(Me.Image.Width) - 5
+                    ImageX = Me.Width - Me.Image.Width - 5
                     ImageY = Convert.ToInt32(Me.Height / 2) - Convert.ToInt32(Me.Image.Height / 2)
                 Case ContentAlignment.TopCenter
                     ImageX = Convert.ToInt32(Me.Width / 2) - Convert.ToInt32(Me.Image.Width / 2)
                     ImageY = 5
                 Case ContentAlignment.TopLeft
-                    ImageX = Convert.ToInt32(5)
+                    ImageX = 5
                     ImageY = 5
                 Case ContentAlignment.TopRight
-                    ImageX = Convert.ToInt32(Me.Width) - Convert.ToInt32(Me.Image.Width) - 5
+                    ImageX = Me.Width - Me.Image.Width - 5
                     ImageY = 5
             End Select
 
@@ -276,36 +276,36 @@ Partial Public Class MyButton
             ' sunken look.
             Case MouseState.MouseDown
 
-                pevent.Graphics.FillRectangle(fillBrush5, Me.ClientRectangle)
-                ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderColor2, ButtonBorderStyle.Solid)
+                pevent.Graphics.FillRectangle(downBrush, Me.ClientRectangle)
+                ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderFocusColor, ButtonBorderStyle.Solid)
 
                 If Me.Image IsNot Nothing Then
                     pevent.Graphics.DrawImage(Me.Image, New Point(ImageX + 2, ImageY + 2))
                 End If
 
-                pevent.Graphics.DrawString(Me.Text, Me.Font, fillBrush4, TextX + 2, TextY + 2, sf)
+                pevent.Graphics.DrawString(Me.Text, Me.Font, hoverTextBrush, TextX + 2, TextY + 2, sf)
 
             Case MouseState.MouseHover
 
-                pevent.Graphics.FillRectangle(fillBrush1, Me.ClientRectangle)
-                ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderColor2, ButtonBorderStyle.Solid)
+                pevent.Graphics.FillRectangle(hoverBrush, Me.ClientRectangle)
+                ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderFocusColor, ButtonBorderStyle.Solid)
 
                 If Me.Image IsNot Nothing Then
                     pevent.Graphics.DrawImage(Me.Image, New Point(ImageX, ImageY))
                 End If
 
-                pevent.Graphics.DrawString(Me.Text, Me.Font, fillBrush4, TextX, TextY, sf)
+                pevent.Graphics.DrawString(Me.Text, Me.Font, hoverTextBrush, TextX, TextY, sf)
 
             Case MouseState.MouseLeave
 
-                pevent.Graphics.FillRectangle(fillBrush2, Me.ClientRectangle)
-                ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderColor1, ButtonBorderStyle.Solid)
+                pevent.Graphics.FillRectangle(normalBrush, Me.ClientRectangle)
+                ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderColor, ButtonBorderStyle.Solid)
 
                 If Me.Image IsNot Nothing Then
                     pevent.Graphics.DrawImage(Me.Image, New Point(ImageX, ImageY))
                 End If
 
-                pevent.Graphics.DrawString(Me.Text, Me.Font, fillBrush3, TextX, TextY, sf)
+                pevent.Graphics.DrawString(Me.Text, Me.Font, textBrush, TextX, TextY, sf)
 
             Case MouseState.MouseUp
 
@@ -314,35 +314,35 @@ Partial Public Class MyButton
                 ' MouseLeave and the normal look is drawn.
                 If _OldMouseState = MouseState.MouseDown Then
 
-                    pevent.Graphics.FillRectangle(fillBrush1, Me.ClientRectangle)
-                    ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderColor2, ButtonBorderStyle.Solid)
+                    pevent.Graphics.FillRectangle(hoverBrush, Me.ClientRectangle)
+                    ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderFocusColor, ButtonBorderStyle.Solid)
 
                     If Me.Image IsNot Nothing Then
                         pevent.Graphics.DrawImage(Me.Image, New Point(ImageX, ImageY))
                     End If
 
-                    pevent.Graphics.DrawString(Me.Text, Me.Font, fillBrush4, TextX, TextY, sf)
+                    pevent.Graphics.DrawString(Me.Text, Me.Font, hoverTextBrush, TextX, TextY, sf)
 
                 Else
 
-                    pevent.Graphics.FillRectangle(fillBrush2, Me.ClientRectangle)
-                    ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderColor1, ButtonBorderStyle.Solid)
+                    pevent.Graphics.FillRectangle(normalBrush, Me.ClientRectangle)
+                    ControlPaint.DrawBorder(pevent.Graphics, Me.ClientRectangle, Me._BorderColor, ButtonBorderStyle.Solid)
 
                     If Me.Image IsNot Nothing Then
                         pevent.Graphics.DrawImage(Me.Image, New Point(ImageX, ImageY))
                     End If
 
-                    pevent.Graphics.DrawString(Me.Text, Me.Font, fillBrush3, TextX, TextY, sf)
+                    pevent.Graphics.DrawString(Me.Text, Me.Font, textBrush, TextX, TextY, sf)
 
                 End If
 
         End Select
 
-        fillBrush1.Dispose()
-        fillBrush2.Dispose()
-        fillBrush3.Dispose()
-        fillBrush4.Dispose()
-        fillBrush5.Dispose()
+        hoverBrush.Dispose()
+        normalBrush.Dispose()
+        textBrush.Dispose()
+        hoverTextBrush.Dispose()
+        downBrush.Dispose()
         sf.Dispose()
 
     End Sub
