@@ -69,10 +69,9 @@ Public Partial Class TransparentLabel
             For X As Int16 = 0 To Width - 1
                 For Y As Int16 = 0 To Height - 1
                     Dim c As Color = bmp.GetPixel(X, Y)
-                    Dim ck As Int32 = c.ToArgb
                     ' A pixel still holding the DeepPink fill was not touched by the text, so it
                     ' is cut from the Region.
-                    If ck.ToString = Color.DeepPink.ToArgb.ToString Then gp.AddRectangle(New Rectangle(X, Y, 1, 1))
+                    If c.ToArgb = Color.DeepPink.ToArgb Then gp.AddRectangle(New Rectangle(X, Y, 1, 1))
                 Next
             Next
             ' The Region already limits output to the letter shapes, so a solid ForeColor fill
