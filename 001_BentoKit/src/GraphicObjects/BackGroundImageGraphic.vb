@@ -72,9 +72,6 @@ Namespace GraphicObjects
 					g.Transform  = gm
 				End If
 
-				Dim newY as Integer
-				Dim newX as Integer
-
 				Dim Image as Image = Me.GetImage()
 				' When no image could be loaded, nothing is drawn, and the Graphics state is still
 				' restored by EndContainer.
@@ -84,10 +81,8 @@ Namespace GraphicObjects
 						' AutoSize gives the same physical size at the container's resolution. For
 						' example, 300 px at 300 dpi in a 96 dpi container gives 96 px. Width and
 						' Height are overwritten on every paint.
-						newX = CInt (Image.Width / Image.HorizontalResolution  * (Me.Container.HorizontalResolution))
-						newY = CInt (Image.Height/ Image.VerticalResolution * (Me.Container.VerticalResolution))
-                        Me.Height = newY
-                        Me.Width = newX
+						Me.Width = CInt (Image.Width / Image.HorizontalResolution  * (Me.Container.HorizontalResolution))
+						Me.Height = CInt (Image.Height/ Image.VerticalResolution * (Me.Container.VerticalResolution))
 					End If
 
 					g.DrawImage(Image, X, Y, Width, Height)

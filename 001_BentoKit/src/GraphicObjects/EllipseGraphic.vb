@@ -40,18 +40,16 @@ Public Class EllipseGraphic : Inherits ShapeGraphic
     ''' </summary>
     Public Overrides Sub Draw(ByVal g As System.Drawing.Graphics)
         Dim pState As GraphicsContainer  ' For saving graphic state
-        Dim mSave As Matrix   ' For saving graphic state
         Dim mTransform As Matrix ' For rotating transform
 
         ' Save graphic state
         pState = g.BeginContainer
         ' Graphics.Transform returns a copy, so changing it affects the surface only once it is
         ' assigned back.
-        mSave = g.Transform
+        mTransform = g.Transform
 
         ' Rotate?
         If Not m_Rotation = 0 Then
-            mTransform = mSave
             ' Rotates by m_Rotation degrees about the top-left corner (X, Y), not the centre.
             ' Append applies it after any transform already on the surface.
             mTransform.RotateAt(m_Rotation, New PointF(X, Y), Drawing2D.MatrixOrder.Append)
@@ -74,7 +72,7 @@ Public Class EllipseGraphic : Inherits ShapeGraphic
 
         ' Restore graphic state
         g.EndContainer(pState)
-        mSave.Dispose()
+        mTransform.Dispose()
     End Sub
 
 End Class

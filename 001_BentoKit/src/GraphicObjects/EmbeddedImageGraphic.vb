@@ -71,9 +71,6 @@ Namespace GraphicObjects
 				End If
 
 
-				Dim newY as Integer
-				Dim newX as Integer
-
 				' With no image, nothing is drawn, but the container is still closed.
 				If Me.m_Image IsNot Nothing Then
 
@@ -81,10 +78,8 @@ Namespace GraphicObjects
 						' AutoSize keeps the image's physical size at the container's resolution.
 						' For example, 300 px at 300 dpi drawn in a 96 dpi container gives 96 px.
 						' This overwrites Width and Height on every paint.
-						newX = CInt (m_Image.Width / m_Image.HorizontalResolution  * (Me.Container.HorizontalResolution))
-						newY = CInt (m_Image.Height/ m_Image.VerticalResolution * (Me.Container.VerticalResolution))
-                        Me.Height = newY
-                        Me.Width = newX
+						Me.Width = CInt (m_Image.Width / m_Image.HorizontalResolution  * (Me.Container.HorizontalResolution))
+						Me.Height = CInt (m_Image.Height/ m_Image.VerticalResolution * (Me.Container.VerticalResolution))
 					End If
 
 					g.DrawImage(m_Image, X, Y, Width, Height)
