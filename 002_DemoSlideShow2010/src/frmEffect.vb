@@ -95,7 +95,7 @@ Public Class frmEffect
         Gr.Clear(Pic.BackColor)
 
         ' Establecer el Zoom al tamaño de la imagen y reiniciar el contador
-        VelocidadEfecto = CInt(15)
+        VelocidadEfecto = 15
         Contador = 0
 
         ' Establecer el Rectangulo de la pintura al comienzo
