@@ -31,7 +31,7 @@ Public Class driveList
 
         For Each drive As String In drives
             Dim shinfo As New API.SHFILEINFO()
-            API.SHGetFileInfo(drive, 128, shinfo, Marshal.SizeOf(shinfo), 1793)
+            API.SHGetFileInfo(drive, API.FILE_ATTRIBUTE_NORMAL, shinfo, Marshal.SizeOf(shinfo), API.SHGFI_ICON Or API.SHGFI_SMALLICON Or API.SHGFI_DISPLAYNAME Or API.SHGFI_TYPENAME)
             Dim driveIcon As Icon = Icon.FromHandle(shinfo.hIcon)
             ' The icon is keyed by display name, the same text as the item, so OnDrawItem can
             ' find it by item text.
