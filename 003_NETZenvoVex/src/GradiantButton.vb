@@ -108,18 +108,18 @@ Public Class GradiantButton
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim TextSize As New System.Drawing.SizeF
-        Dim myBrush As System.Drawing.Brush
-        Dim myBrush_Hover As System.Drawing.Brush
-        Dim PshBrush As System.Drawing.Brush
+        Dim fillBrush As System.Drawing.Brush
+        Dim hoverBrush As System.Drawing.Brush
+        Dim textBrush As System.Drawing.Brush
         ' All three gradients run vertically over the full control height. The text brush also
         ' spans the control, not the text, so short text shows only the middle of its gradient.
-        myBrush_Hover = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), FillColorHover, FillColorHover_Gradiant)
-        myBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), _FillColor, _FillColor_Gradiant)
-        PshBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), _TextColor, _TextColor_Gradiant)
+        hoverBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), FillColorHover, FillColorHover_Gradiant)
+        fillBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), _FillColor, _FillColor_Gradiant)
+        textBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), _TextColor, _TextColor_Gradiant)
         If SwapMouse = True Then
-            e.Graphics.FillRectangle(myBrush_Hover, Me.ClientRectangle)
+            e.Graphics.FillRectangle(hoverBrush, Me.ClientRectangle)
         Else
-            e.Graphics.FillRectangle(myBrush, Me.ClientRectangle)
+            e.Graphics.FillRectangle(fillBrush, Me.ClientRectangle)
         End If
         ' Only the border shows the pressed state: Bump while down, Etched otherwise.
         If DownMouse = True Then
@@ -131,10 +131,10 @@ Public Class GradiantButton
         ' rounds halves to even, so 12.5 becomes 12. Text wider than the control gets a negative x
         ' and is cut off on both sides.
         TextSize = e.Graphics.MeasureString(_Text, textFont)
-        e.Graphics.DrawString(_Text, textFont, PshBrush, System.Convert.ToInt32(Me.Width / 2) - System.Convert.ToInt32(TextSize.Width / 2), System.Convert.ToInt32(Me.Height / 2) - System.Convert.ToInt32(TextSize.Height / 2))
-        myBrush_Hover.Dispose()
-        myBrush.Dispose()
-        PshBrush.Dispose()
+        e.Graphics.DrawString(_Text, textFont, textBrush, System.Convert.ToInt32(Me.Width / 2) - System.Convert.ToInt32(TextSize.Width / 2), System.Convert.ToInt32(Me.Height / 2) - System.Convert.ToInt32(TextSize.Height / 2))
+        hoverBrush.Dispose()
+        fillBrush.Dispose()
+        textBrush.Dispose()
     End Sub
 
     ''' <summary>
