@@ -197,7 +197,7 @@ Public Class frmMain
 
             rs.MoveNext()
         End While
-        ' MaxCnt is the number of extracted pictures, and getFiles sizes Loaded from it.
+        ' MaxCnt is the number of extracted pictures.
         MaxCnt = J
         rs.Close()
         vData.Close()
@@ -205,17 +205,17 @@ Public Class frmMain
         B = New Bitmap(160, 160, Imaging.PixelFormat.Format24bppRgb)
         Application.DoEvents()
 
-        Dim Kyokugen() As String
+        Dim Drives() As String
         Dim GPath As String
 
-        Kyokugen = IO.Directory.GetLogicalDrives
+        Drives = IO.Directory.GetLogicalDrives
         Dim I As Integer
         ' The drives are added again for each listing, so the ones of the last listing go first.
         T1.Nodes.Clear()
-        For I = 0 To UBound(Kyokugen)
+        For I = 0 To UBound(Drives)
             ' The root without its separator, for example "C:", becomes the drive node text that
             ' GotoPath matches.
-            Me.Add_Drive(IO.Path.GetPathRoot(Kyokugen(I)).TrimEnd(IO.Path.DirectorySeparatorChar))
+            Me.Add_Drive(IO.Path.GetPathRoot(Drives(I)).TrimEnd(IO.Path.DirectorySeparatorChar))
         Next
 
         GPath = ApriPath + "\Temp"
@@ -272,13 +272,11 @@ ErrHandle:
         On Error GoTo ErrHandle
 
         Dim Fname As String
-        Dim Folder_Num As Integer
         Fname = Dir(Path & "\*.*", FileAttribute.ReadOnly)
         Do While Fname <> ""
             add_item(Path, Fname)
             Fname = Dir()
         Loop
-        Folder_Num = MaxCnt
         ReDim Loaded(L2.Items.Count)
 ErrHandle:
         ' An empty folder lists nothing to focus.
@@ -360,7 +358,6 @@ ErrHandle:
         ' Both sides are 160, so the bitmap is square and the two constants can be given in either
         ' order.
         Const THeight As Integer = 160
-        Dim BG As System.Drawing.SolidBrush
         Dim PN As Pen = New Pen(colbl)
         Dim PNts As Pen = New Pen(colts)
         Dim PNtl As Pen = New Pen(coltl)
@@ -571,9 +568,7 @@ ErrHandle:
     Private Sub L2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles L2.Click
 
         Dim F As System.IO.FileStream
-        Dim TrgtImg As Image
         Dim c As Char() = New Char(0) {"\"}
-        Dim Stm As ADODB.Stream
 
         F = New System.IO.FileStream(L2.FocusedItem.SubItems.Item(4).Text, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Try
@@ -940,7 +935,7 @@ ErrHandle:
 
                 File_New = False
                 For k = 0 To 7
-                    If FilesInDir(i).Extension.ToString = Formats(k) Then
+                    If FilesInDir(i).Extension = Formats(k) Then
                         File_New = True
                         Exit For
                     End If
