@@ -210,7 +210,7 @@ Public Class frmMain
 
         Drives = IO.Directory.GetLogicalDrives
         Dim I As Integer
-        ' The drives are added again for each listing, so the ones of the last listing go first.
+        ' The drives are added again for each listing, so those of the last listing are cleared first.
         T1.Nodes.Clear()
         For I = 0 To UBound(Drives)
             ' The root without its separator, for example "C:", becomes the drive node text that
